@@ -430,6 +430,8 @@ L0:
             Next
         Next
         'GroupBox1
+        CDC = 10
+        dTantoPorCiento = 100
         CheckBoxSS.Checked = True
         TextBoxCDC.Text = "10"
         TextBoxSaturacion.Text = "100"
@@ -557,12 +559,12 @@ ErrorAlerta:
                 For I = 0 To 1
                     For J = 1 To 12
                         If sDatos = Nothing Then
-                            sDatos = dTabla(I, J) & ""
+                            sDatos = myDataTable.Rows(I).Item(J) & ""
                         Else
                             If J = 1 Then
-                                sDatos = sDatos & vbCrLf & dTabla(I, J)
+                                sDatos = sDatos & vbCrLf & myDataTable.Rows(I).Item(J)
                             Else
-                                sDatos = sDatos & "|" & dTabla(I, J)
+                                sDatos = sDatos & "|" & myDataTable.Rows(I).Item(J)
                             End If
                         End If
                     Next
