@@ -114,7 +114,11 @@ Public Class FormGeneralTests
             Respondiendo(Sub() Menu(f, "Archivo", "Abrir"), sRuta)
             Assert.Equal(84.4, CDbl(t.Rows(0)(1)))
 
-            IO.File.WriteAllText(sRuta, IO.File.ReadAllText(sRuta).Replace("64.8|True|0|100", "50|False|9|80"))
+            IO.File.WriteAllText(sRuta, IO.File.ReadAllText(sRuta).Replace("64.8|True|0|100", "64.8|True|0|50"))
+            Respondiendo(Sub() Menu(f, "Archivo", "Abrir"), sRuta)
+            Assert.Equal("32.4", Control(Of TextBox)(f, "TextBoxValorAbsoluto").Text)
+
+            IO.File.WriteAllText(sRuta, IO.File.ReadAllText(sRuta).Replace("64.8|True|0|50", "50|False|9|80"))
             Respondiendo(Sub() Menu(f, "Archivo", "Abrir"), sRuta)
             Assert.Equal({"50", "80", "0"}, {"TextBoxCDC", "TextBoxSaturacion", "TextBoxValorAbsoluto"}.Select(Function(n) Control(Of TextBox)(f, n).Text))
             Assert.False(Control(Of CheckBox)(f, "CheckBoxSS").Checked)

@@ -378,7 +378,7 @@ L0:     If TextBoxSaturacion.Text = "" Then
             If dValorAbsoluto > CDC Or dValorAbsoluto < 0 Then
                 MsgBox("El % de la capacidad de campo no puede ser menor que cero ni mayor que 100")
                 dTantoPorCiento = 100
-                dValorAbsoluto = 10
+                dValorAbsoluto = CDC
                 TextBoxSaturacion.Text = dTantoPorCiento
                 TextBoxValorAbsoluto.Text = dValorAbsoluto
             End If
@@ -506,11 +506,13 @@ L0:
         Else
             Exit Sub
         End If
-        ' Setting the check box and the text boxes raises their change events, which recompute the
-        ' initial absolute reserve from the CDC and percentage already read from the file.
+        ' Setting the check box and the text boxes raises their change events only where a value
+        ' differs, so the check box handler is run once more to recompute the initial absolute
+        ' reserve from the CDC and percentage already read from the file.
         CheckBoxSS.Checked = bSaturadoInicio
         TextBoxCDC.Text = CDC
         TextBoxSaturacion.Text = dTantoPorCiento
+        CheckBoxSS_CheckedChanged(CheckBoxSS, EventArgs.Empty)
         ' Results of an earlier calculation are dropped so they are not shown against the loaded
         ' inputs.
         If bEjecutado Then

@@ -65,7 +65,7 @@ namespace BHFormData_implementation______
 			i = 0;
 			// Each sector takes two half-steps: the divider line at its edge, then the icon at its
 			// middle.
-			var angle1 = -angle;
+			var angle1 = Rot - angle;
 			if (i <= _1)
 			{
 				while (true)
