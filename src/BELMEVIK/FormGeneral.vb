@@ -656,21 +656,18 @@ L0:
     Public Function ConnectExcel(ByVal x As Object) As Object
         On Error Resume Next
         Dim xExcel As Object
-        Dim x2 As Object
         Err.Clear()
         ' An already running Excel is reused, and a new instance is started only if none is found.
         ' If both fail the function returns Nothing, which the caller checks.
-        x2 = GetObject(, "Excel.Application")
+        xExcel = GetObject(, "Excel.Application")
         If Err.Number = 0 Then GoTo L5
         Err.Clear()
-        x2 = CreateObject("Excel.Application")
+        xExcel = CreateObject("Excel.Application")
         If Err.Number = 0 Then GoTo L5
         MsgBox("No tienes instalada ninguna version de Excel compatible con este programa.", MsgBoxStyle.Critical, "LanlaTor - Alerta")
         Exit Function
-L5:     x2.WindowState = -4140 'minimizado
-        x2.Visible = True
-        xExcel = x2
-        x2 = Nothing
+L5:     xExcel.WindowState = -4140 'minimizado
+        xExcel.Visible = True
         ConnectExcel = xExcel
     End Function
 
