@@ -1,4 +1,4 @@
-' One test a job of ../shared/JOBS.md, each driving FormGeneral through its controls and menus.
+' Tests driving FormGeneral through its controls and menus, as a user does.
 Public Class FormGeneralTests
     <Fact>
     Public Sub StartShowsTheDefaults()
